@@ -67,8 +67,8 @@ Public Class frmitemUpdate
         sql = "Select * from itemmast where itemid ='" & Replace(itemid, "'", "''") & "'"
         comDT = New DataTable
         comDT = ReturnDT(sql)
-        ' With no matching row the whole application ends here.
-        If comDT.Rows.Count > 0 Then
+        ' With no matching row, or when the lookup fails, the whole application ends here.
+        If comDT IsNot Nothing AndAlso comDT.Rows.Count > 0 Then
             txtItemName.Text = comDT.Rows(0)("ItemName").ToString
             txtPrintName.Text = comDT.Rows(0)("PrintName").ToString
 
@@ -155,7 +155,7 @@ Public Class frmitemUpdate
 
             comDT = New DataTable
             comDT = ReturnDT(sql)
-            If comDT.Rows.Count > 0 Then
+            If comDT IsNot Nothing AndAlso comDT.Rows.Count > 0 Then
                 txtItemName.Text = comDT.Rows(0)("ItemName").ToString
                 txtPrintName.Text = comDT.Rows(0)("PrintName").ToString
 
