@@ -49,6 +49,7 @@ Public Class frmitemUpdate
         dbuserid = srd.ReadLine
         dbLoginType = "S"
         itemid = srd.ReadLine
+        srd.Close()
         txtItemid.Text = itemid
         A_MasterName = strCompid
 
