@@ -54,11 +54,11 @@ Public Class frmitemUpdate
         A_MasterName = strCompid
 
         If dbLoginType = "S" Then
-            strcn = String.Format("Persist Security Info = False;Data Source =" & dbServer & ";Initial Catalog =" & A_MasterName & ";user id =" & dbuserid & ";password=" & dbpwd & ";")
+            strcn = String.Format("Persist Security Info = False;Data Source ={0};Initial Catalog ={1};user id ={2};password={3};", dbServer, A_MasterName, dbuserid, dbpwd)
 
 
         Else
-            strcn = String.Format("Integrated Security=SSPI;Persist Security Info=False;Data Source =" & dbServer & ";Initial Catalog =master")
+            strcn = String.Format("Integrated Security=SSPI;Persist Security Info=False;Data Source ={0};Initial Catalog =master", dbServer)
         End If
 
         conmaster = New SqlConnection(strcn)
