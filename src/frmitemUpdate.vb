@@ -66,7 +66,6 @@ Public Class frmitemUpdate
         txtItemid.Enabled = False
         ' Doubling single quotes keeps an id containing an apostrophe a valid literal.
         sql = "Select * from itemmast where itemid ='" & Replace(itemid, "'", "''") & "'"
-        comDT = New DataTable
         comDT = ReturnDT(sql)
         ' With no matching row, or when the lookup fails, the whole application ends here.
         If comDT IsNot Nothing AndAlso comDT.Rows.Count > 0 Then
@@ -112,7 +111,7 @@ Public Class frmitemUpdate
 
             If conmaster.State <> ConnectionState.Open Then conmaster.Open()
             Dim Dt As New DataTable
-            Dim Scom As New SqlCommand
+            Dim Scom As SqlCommand
             If Tranact Then
                 Scom = New SqlCommand(strsql, conmaster, Tran)
 
@@ -154,7 +153,6 @@ Public Class frmitemUpdate
             ' neither test.
             sql = "Select top 1 * from itemmast where printname = itemname or printname = '' order by itemid "
 
-            comDT = New DataTable
             comDT = ReturnDT(sql)
             If comDT IsNot Nothing AndAlso comDT.Rows.Count > 0 Then
                 txtItemName.Text = comDT.Rows(0)("ItemName").ToString
